@@ -410,11 +410,32 @@ Public Class LogTexts
             DisplayForm(NewTitle, EnableSaveAs).ShowDialog()
         End If
     End Sub
+    ''' <summary>Writes every entry as readable lines. Content is preceded by its length, so text
+    ''' of several lines comes back exactly in OpenFrom.</summary>
     Public Sub SaveAs(FilePath As String, Optional Append As Boolean = False)
-
+        Using sw As New IO.StreamWriter(FilePath, Append)
+            For Each iLog As LogText In mCol
+                With iLog
+                    sw.Write("Title: " & .Title & vbCrLf & "Status: " & .Status & vbCrLf & "Headlined: " & .Headlined & vbCrLf &
+                             "Content: " & .Content.Length & vbCrLf & .Content & vbCrLf & vbCrLf)
+                End With
+            Next
+        End Using
     End Sub
     Public Sub OpenFrom(FilePath As String)
-
+        Dim text As String = IO.File.ReadAllText(FilePath), pos As Integer
+        Dim readLine = Function(name As String) As String
+                           Dim lineEnd As Integer = text.IndexOf(vbCrLf, pos)
+                           Dim value As String = text.Substring(pos + name.Length, lineEnd - pos - name.Length)
+                           pos = lineEnd + 2
+                           Return value
+                       End Function
+        Do While pos < text.Length
+            Dim iLog As LogText = Add(readLine("Title: "), readLine("Status: "), readLine("Headlined: "))
+            Dim length As Integer = readLine("Content: ")
+            iLog.Content = text.Substring(pos, length)
+            pos += length + 4
+        Loop
     End Sub
 End Class
 Public Class LogText

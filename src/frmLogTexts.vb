@@ -114,6 +114,10 @@ Friend Class frmLogTexts
     End Sub
 
     Private Sub cmdSave_Click(sender As Object, e As EventArgs) Handles cmdSave.Click
+        Using dialog As New SaveFileDialog
+            dialog.Filter = "Text files (*.txt)|*.txt|All files (*.*)|*.*"
+            If dialog.ShowDialog(Me) = DialogResult.OK Then mLogTexts.SaveAs(dialog.FileName)
+        End Using
     End Sub
 
 
