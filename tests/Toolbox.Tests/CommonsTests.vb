@@ -53,4 +53,25 @@ Public Class CommonsTests
         Assert.Null(Commons1.CombineImage(New Bitmap(2, 2), New Bitmap(2, 2)))
         Assert.Null(New LogTexts().DisplayForm())
     End Sub
+
+    <Fact>
+    Sub OokiiBrowseFolder_GivesTheChosenFolderOrEmptyOnCancel()
+        Modal.OnNext(Sub(d) d.Close())
+        Assert.Equal("", Commons1.OokiiBrowseFolder(IO.Path.GetTempPath, "Pick"))
+        Dim folder As String = IO.Path.GetTempPath.TrimEnd(IO.Path.DirectorySeparatorChar)
+        Modal.OnNext(Sub(d) d.AcceptButton.PerformClick())
+        Assert.Equal(folder, Commons1.OokiiBrowseFolder(folder))
+    End Sub
+
+    <Fact>
+    Sub ShowInfoNoticeBubble_AndScrollToEnd()
+        Dim ni As NotifyIcon = Commons1.ShowInfoNoticeBubble("Title", "Text", 0)
+        Assert.True(ni.Visible)
+        Assert.Equal("Title", ni.BalloonTipTitle)
+        Assert.Equal("Text", ni.BalloonTipText)
+        ni.Dispose()
+        Dim tb As New TextBox With {.Text = "abc"}
+        Commons1.ScrollToEnd(tb)
+        Assert.Equal(3, tb.SelectionStart)
+    End Sub
 End Class

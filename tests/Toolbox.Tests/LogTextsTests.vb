@@ -70,4 +70,55 @@ Public Class LogTextsTests
         Assert.Equal(2, read.Count)
         f.Close()
     End Sub
+
+    <Fact>
+    Sub LogText_AddsAndInsertsContent()
+        Dim logs As New LogTexts
+        logs.Add("a")
+        Dim entry As LogText = logs.Add("b", "ok", True)
+        Assert.Equal(2, logs.Count)
+        Assert.Same(entry, logs.Current)
+        Assert.Same(entry, logs(1))
+        entry.AddContent("one")
+        entry.InsertContentAtStart("zero ")
+        entry.AddSectionBreak()
+        Assert.Equal("zero one" & Environment.NewLine & Commons1.LogTextSectionBreak & Environment.NewLine, entry.Content)
+        entry.Content = "x"
+        entry.AddContent("y", True)
+        entry.InsertContentAtStart("w", True)
+        Dim stamp As String = TimeOfDay.ToShortTimeString & " | " & DateString
+        Assert.Equal(stamp & vbCrLf & "wx" & stamp & Environment.NewLine & "y" & Environment.NewLine, entry.Content)
+    End Sub
+
+    <Fact>
+    Sub Viewer_ShowsOneEntryAsTextAndSeveralAsAList()
+        Commons1.IamActivated = True
+        Dim one As New LogTexts("Step", "Result")
+        one.Add("Walls", "Done").AddContent("text")
+        Dim f As frmLogTexts = one.DisplayForm("Checks")
+        f.Show()
+        Assert.Equal("Checks", f.Text)
+        Assert.False(f.lvLogs.Visible)
+        Assert.StartsWith("Step:Walls" & vbNewLine & "Result:Done" & vbNewLine, f.txLog.Text)
+        Assert.EndsWith("text" & Environment.NewLine, f.txLog.Text)
+        f.Close()
+        Dim several As New LogTexts
+        several.Add("Walls", "Done").errorCount = 2
+        With several.Add("Roof", "", True)
+            .errorCount = 1
+            .AddContent("roof text")
+        End With
+        several.Add("Floor").AddContent("floor text")
+        f = several.DisplayForm()
+        f.Show()
+        Assert.True(f.lvLogs.Visible)
+        Assert.Equal("Done | 2 error(s)", several(0).Status)
+        Assert.Equal("1 error(s)", f.lvLogs.Items(1).SubItems(1).Text)
+        Assert.True(f.lvLogs.Items(1).Font.Bold)
+        Assert.False(f.lvLogs.Items(2).Font.Bold)
+        f.lvLogs.Items(2).Selected = True
+        Assert.Equal("floor text" & Environment.NewLine, f.txLog.Text)
+        f.Close()
+        Assert.Equal(ColumnHeaderStyle.None, CType(New LogTexts("").DisplayForm(), frmLogTexts).lvLogs.HeaderStyle)
+    End Sub
 End Class
