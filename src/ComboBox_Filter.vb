@@ -102,6 +102,9 @@ Public Class ComboBox_Filter
                 Try
                     RemoveHandler mcombo.SelectedIndexChanged, AddressOf selectIndexChanged
                     RemoveHandler mcombo.Validated, AddressOf Validated
+                    RemoveHandler mcombo.KeyPress, AddressOf KeyPress
+                    RemoveHandler mcombo.Enter, AddressOf EnterTextbox
+                    RemoveHandler mcombo.Leave, AddressOf LeaveTextbox
                 Catch
                 End Try
                 mcombo = Nothing

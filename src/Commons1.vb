@@ -211,10 +211,15 @@ Public Class Commons1
                 End If
                 ' This removes the space left before the fraction when there are no whole inches.
                 If inch = 0 Then feet_str = feet_str.TrimStart()
-                ' Zero inches makes the output show feet alone, as in 2'.
-                If feet_str = """" Then Inches = 0
             Else : feet_str += """" 'no fraction
             End If 'if no fraction
+            ' Inches that round up to 12 carry into the feet, as in 2'-11.99" to 3'.
+            If inch = 12 AndAlso Not all_In_inches Then
+                Feet += 1
+                feet_str = """"
+            End If
+            ' Zero inches makes the output show feet alone, as in 2'.
+            If feet_str = """" Then Inches = 0
         Else 'not StackUp
             ' Example: 212.995833333333 becomes 212.996.
             Inches = Math.Round(Inches, 3) '212.995833333333->212.996
@@ -276,7 +281,7 @@ Public Class Commons1
         'no dispose
         If ni Is Nothing Then ni = New NotifyIcon()
         ni.Icon = System.Drawing.SystemIcons.Information
-        ni.BalloonTipIcon = ToolTipIcon.Error 'this not applied
+        ni.BalloonTipIcon = ToolTipIcon.Info
         ni.BalloonTipTitle = Title
         ni.BalloonTipText = Message
         ni.Visible = True
@@ -294,9 +299,9 @@ Public Class Commons1
         ' Returns Nothing when not activated.
         If Not IamActivated Then Return Nothing
         'dont dispose the original Image1!
-        Dim bmpImage1 As New Bitmap(Image1.Width, Image1.Height)
-        Dim bmpImage2 As New Bitmap(Image2.Width, Image2.Height)
-        ' Both bitmaps are replaced by the inputs, so Image1 itself is drawn on and returned.
+        Dim bmpImage1 As Bitmap
+        Dim bmpImage2 As Bitmap
+        ' Both names point at the inputs, so Image1 itself is drawn on and returned.
         bmpImage1 = Image1
         bmpImage2 = Image2
         Dim x As Integer, y As Integer
@@ -407,7 +412,9 @@ Public Class LogTexts
         If Not Commons1.IamActivated Then Return
         ' When suppressedUI is set, the modal window is skipped and nothing else happens.
         If Not Commons1.suppressedUI Then
-            DisplayForm(NewTitle, EnableSaveAs).ShowDialog()
+            Using f As Form = DisplayForm(NewTitle, EnableSaveAs)
+                f.ShowDialog()
+            End Using
         End If
     End Sub
     ''' <summary>Writes every entry as readable lines. Content is preceded by its length, so text

@@ -154,17 +154,19 @@ Public Class ProgressionBarX
     Sub NextStepForward(Optional units As Integer = 1, Optional Message As String = Nothing)
         Dim increment As Double
         Me.steps += units
-        ' With 200 steps and a total value of 100, each step adds 0.5. The bar only moves once the
-        ' sum reaches 1, so here it moves on every second step.
-        increment = units / mtotalstep * mtotalValue
+        ' Without a step total there is nothing to divide by, so the bar stays where it is.
+        If mtotalstep = 0 Then Return
+        ' The sum is kept in units of 1/totalSteps, so it stays exact. With 200 steps and a total
+        ' value of 100, each step adds 100/200. The bar only moves once the sum reaches 1, so here
+        ' it moves on every second step.
+        increment = units * mtotalValue
         pluses += increment
-        If pluses < 1 Then
+        If pluses < mtotalstep Then
             Return
         End If
-        ' The Double sum is converted to Integer on assignment, and the leftover fraction is lost
-        ' when pluses is reset.
-        ProgressValue = ProgressValue + pluses
-        pluses = 0
+        ' Only whole values move the bar, and the leftover fraction is kept for the next step.
+        ProgressValue = ProgressValue + Int(pluses / mtotalstep)
+        pluses = pluses Mod mtotalstep
         Running(Message, ProgressValue)
     End Sub
 

@@ -216,12 +216,19 @@ Public Class SelectObjectsDialog
         Set(ByVal Value As Object)
             Dim objItem As ListViewItem
             For Each objItem In MyListView.Items
-                ' Uses value comparison only, with no reference fallback, and does not check
+                ' Compares by value, and by reference for types without one, and does not check
                 ' boxes.
-                If objItem.Tag = Value Then
-                    objItem.Selected = True
-                    Exit For
-                End If
+                Try
+                    If objItem.Tag = Value Then
+                        objItem.Selected = True
+                        Exit For
+                    End If
+                Catch
+                    If objItem.Tag Is Value Then
+                        objItem.Selected = True
+                        Exit For
+                    End If
+                End Try
             Next
         End Set
     End Property
@@ -241,11 +248,12 @@ Public Class SelectObjectsDialog
 #Region "IDisposable Support"
     ' IDisposable
     Protected Overridable Sub Dispose(disposing As Boolean)
-        ' Only clears references. Afterwards, any member that reaches the form or list has nothing
-        ' to use.
+        ' Disposes the form and clears references. Afterwards, any member that reaches the form or
+        ' list has nothing to use.
         If Not Me.disposedValue Then
             If disposing Then
                 mForEachCollection = Nothing
+                frmSelect.Dispose()
                 frmSelect = Nothing
             End If
         End If

@@ -35,23 +35,22 @@ Public Class TextboxX
             position = 1
             Do
                 position = InStr(position, mTextBox.Text, findStr)
-                If position >= mTextBox.SelectionStart Then Exit Do
+                If position > mTextBox.SelectionStart Then Exit Do
                 If position = 0 Then Exit Do
                 found = position
                 position += findStr.Count
             Loop
         Else
-            found = mTextBox.SelectionStart + mTextBox.SelectionLength
-            ' InStr is 1-based and its start position must be at least 1.
-            If found = 0 Then found = 1
+            ' InStr is 1-based, so the search starts just after the selection.
+            found = mTextBox.SelectionStart + mTextBox.SelectionLength + 1
             found = InStr(found, mTextBox.Text, findStr)
         End If
         If found > 0 Then
-            mTextBox.Select(found, findStr.Count - 2)
+            mTextBox.Select(found - 1, findStr.Count)
             mTextBox.Select()
         Else
             If FindPrevious Then
-                mTextBox.Select(1, 0)
+                mTextBox.Select(0, 0)
             Else
                 mTextBox.Select(mTextBox.Text.Length + 1, 0)
             End If
@@ -60,7 +59,7 @@ Public Class TextboxX
     End Sub
     ReadOnly Property Parent As Form
         Get
-            Return mTextBox.Parent
+            Return mTextBox.FindForm
         End Get
     End Property
     Dim saveText As String
@@ -108,7 +107,10 @@ Public Class TextboxX
     End Sub
 
     Private Sub mTextBox_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles mTextBox.Validating
+        ' ignorechanged stops RoundText's own Text assignment from rounding Tag a second time.
+        ignorechanged = True
         RoundText()
+        ignorechanged = False
         If e Is Nothing Then Return
         If DataType Is GetType(String) Then Return
         ' The check uses Tag, not Text. With NonZero set, blank or non-numeric input fails,

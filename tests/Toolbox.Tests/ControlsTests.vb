@@ -29,6 +29,10 @@ Public Class ControlsTests
         caseFilter.Text = "a"
         caseFilter.Text = "A"
         Assert.Equal(2, caseCombo.Items.Count)
+        f.ActiveControl = other
+        filter.Dispose()
+        f.ActiveControl = combo
+        Assert.Same(ok, f.AcceptButton)
         f.Close()
     End Sub
 
@@ -58,8 +62,9 @@ Public Class ControlsTests
     <Fact>
     Sub TextboxX_RoundsNumbersAndRefusesInvalidOnes()
         Commons1.IamActivated = True
-        Dim f As New Form, tb As New TextBox, other As New TextBox, intBox As New TextBox
-        f.Controls.AddRange({other, tb, intBox})
+        Dim f As New Form, tb As New TextBox, other As New TextBox, intBox As New TextBox, panel As New Panel
+        panel.Controls.Add(intBox)
+        f.Controls.AddRange({other, tb, panel})
         f.Show()
         f.ActiveControl = other
         Dim x As New TextboxX(tb, GetType(Double), 2), i As New TextboxX(intBox, GetType(Integer))
@@ -70,6 +75,7 @@ Public Class ControlsTests
         Assert.Equal("3.142", tb.Text)
         intBox.Text = "2.5"
         Assert.Equal("2", intBox.Text)
+        Assert.Same(f, i.Parent)
         f.ActiveControl = tb
         Assert.True(x.IsBeingEdit)
         tb.Text = "-1.23456"
@@ -84,9 +90,11 @@ Public Class ControlsTests
         Modal.OnNext(Sub(d) d.Close())
         f.ActiveControl = other
         Assert.Same(tb, f.ActiveControl)
-        tb.Text = "5"
+        tb.Text = "5.4321"
         f.ActiveControl = other
         Assert.Same(other, f.ActiveControl)
+        Assert.Equal("5.432", tb.Text)
+        Assert.Equal(5.4321, tb.Tag)
         f.Close()
     End Sub
 
@@ -96,12 +104,20 @@ Public Class ControlsTests
         Dim tb As New TextBox With {.Text = "ab<br>cd<br>ef"}
         Dim x As New TextboxX(tb)
         x.ScrollToFindString("<br>")
-        Assert.Equal(3, tb.SelectionStart)
+        Assert.Equal("<br>", tb.SelectedText)
+        Assert.Equal(2, tb.SelectionStart)
         x.ScrollToFindString("<br>")
-        Assert.Equal(9, tb.SelectionStart)
+        Assert.Equal(8, tb.SelectionStart)
         x.ScrollToFindString("<br>", True)
-        Assert.Equal(3, tb.SelectionStart)
+        Assert.Equal(2, tb.SelectionStart)
         x.ScrollToFindString("<br>", True)
-        Assert.Equal(1, tb.SelectionStart)
+        Assert.Equal(0, tb.SelectionStart)
+        tb.Text = "x-x"
+        x.ScrollToFindString("x")
+        Assert.Equal("x", tb.SelectedText)
+        x.ScrollToFindString("x")
+        Assert.Equal(2, tb.SelectionStart)
+        x.ScrollToFindString("x", True)
+        Assert.Equal(0, tb.SelectionStart)
     End Sub
 End Class

@@ -65,6 +65,8 @@ Public Class DialogsTests
             dlg.Show()
             dlg.AddSelectedItem(parts(1))
             Assert.Same(parts(1), dlg.SelectItem)
+            dlg.SelectItem = parts(2)
+            Assert.Equal({parts(1), parts(2)}, dlg.SelectItems.Cast(Of Part)())
             dlg.SelectItems = New Collection From {parts(0), parts(2)}
             Assert.Equal({parts(0), parts(1), parts(2)}, dlg.SelectItems.Cast(Of Part)())
             dlg.MyForm.Close()
