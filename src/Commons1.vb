@@ -100,7 +100,7 @@ Public Class Commons1
     Public Shared Function LengthToArchitecture(length As Double, Optional StackUp As Boolean = False, Optional NoFormat As Boolean = False,
                        Optional precision As Integer = 12, Optional all_In_inches As Boolean = False, Optional no3x As Boolean = False) As String
         If Double.IsNaN(length) Then Return "N/A"
-        Dim isNegative As Boolean, feet_str As String = "", decimal_str As String = ""
+        Dim isNegative As Boolean, inch_str As String = "", length_str As String = ""
         Dim Feet As Double, Inches As Double
         ' The sign is removed here and is only added back when the text is built.
         If length < 0 Then 'ex: -7'6"
@@ -115,20 +115,20 @@ Public Class Commons1
         If StackUp = True Then
             Dim inchFraction As Double = Inches - Fix(Inches), inch As Integer = CInt(Fix(Inches))
             If inch = 0 Then 'no integer part 1/2
-                feet_str = ""
+                inch_str = ""
             Else 'integer part ie: 3-1/2
-                feet_str = inch.ToString
+                inch_str = inch.ToString
             End If
             If precision = 0 Then
                 ' Exactly one half rounds down.
                 If inchFraction > 1 / 2 Then
                     inch += 1
-                    feet_str = inch.ToString
+                    inch_str = inch.ToString
                 End If
-                feet_str += """"
+                inch_str += """"
             ElseIf inchFraction > 0 Then 'include fraction
                 Dim fn As Integer, fd As Integer
-                Dim dict As New List(Of Object) 'fraction_num, factor
+                Dim fractions As New List(Of Object) 'fraction_num, factor
                 Dim i_values(,) As Integer =
                         {{0, 1}, {1, 2}, {1, 3}, {2, 3},
                          {1, 4}, {3, 4},
@@ -150,38 +150,38 @@ Public Class Commons1
                     ElseIf no3x = True AndAlso fd Mod 3 = 0 Then
                         Continue For
                     End If
-                    dict.Add({fn, fd})
+                    fractions.Add({fn, fd})
                 Next
                 'sort with sorted array
-                dict.Sort(Function(obj1, obj2)
-                              Dim f1 As Double, f2 As Double
-                              Dim fn1 As Integer = obj1(0)
-                              Dim fd1 As Integer = obj1(1)
-                              Dim fn2 As Integer = obj2(0)
-                              Dim fd2 As Integer = obj2(1)
-                              f1 = fn1 / fd1
-                              f2 = fn2 / fd2
-                              If f1 > f2 Then
-                                  Return 1
-                              ElseIf f1 < f2 Then
-                                  Return -1
-                              Else
-                                  Return 0
-                              End If
-                          End Function)
+                fractions.Sort(Function(obj1, obj2)
+                                   Dim f1 As Double, f2 As Double
+                                   Dim fn1 As Integer = obj1(0)
+                                   Dim fd1 As Integer = obj1(1)
+                                   Dim fn2 As Integer = obj2(0)
+                                   Dim fd2 As Integer = obj2(1)
+                                   f1 = fn1 / fd1
+                                   f2 = fn2 / fd2
+                                   If f1 > f2 Then
+                                       Return 1
+                                   ElseIf f1 < f2 Then
+                                       Return -1
+                                   Else
+                                       Return 0
+                                   End If
+                               End Function)
                 'find nearest fraction
-                Dim selected As Integer
+                Dim nextIndex As Integer
                 fn = 0
                 fd = 0
                 ' This walks adjacent pairs and takes the closer end, with ties going to the lower
                 ' one. At precision 8, 0.3 lies between 1/4 and 3/8 and rounds to 1/4.
-                For Each obj In dict
-                    selected += 1
+                For Each obj In fractions
+                    nextIndex += 1
                     ' The last entry has no successor to compare with.
-                    If selected = dict.Count Then Exit For 'can't iterat dict.count-1
+                    If nextIndex = fractions.Count Then Exit For 'can't iterat fractions.count-1
                     Dim num0 As Double, num1 As Double
                     Dim fn0 As Integer, fd0 As Integer, fn1 As Integer, fd1 As Integer
-                    Dim fnfd1 As Object = dict(selected)
+                    Dim fnfd1 As Object = fractions(nextIndex)
                     fn0 = obj(0)
                     fd0 = obj(1)
                     fn1 = fnfd1(0)
@@ -202,53 +202,53 @@ Public Class Commons1
                     End If
                 Next
                 If inchFraction = 0 Then
-                    feet_str += """"
+                    inch_str += """"
                 ElseIf inchFraction = 1 Then
                     inch += 1
-                    feet_str = inch.ToString & """"
+                    inch_str = inch.ToString & """"
                 Else
-                    feet_str += " " + IIf(NoFormat, "", "{\H0.7x;\S") + fn.ToString + "/" + fd.ToString + """"
+                    inch_str += " " + IIf(NoFormat, "", "{\H0.7x;\S") + fn.ToString + "/" + fd.ToString + """"
                 End If
                 ' This removes the space left before the fraction when there are no whole inches.
-                If inch = 0 Then feet_str = feet_str.TrimStart()
-            Else : feet_str += """" 'no fraction
+                If inch = 0 Then inch_str = inch_str.TrimStart()
+            Else : inch_str += """" 'no fraction
             End If 'if no fraction
             ' Inches that round up to 12 carry into the feet, as in 2'-11.99" to 3'.
             If inch = 12 AndAlso Not all_In_inches Then
                 Feet += 1
-                feet_str = """"
+                inch_str = """"
             End If
             ' Zero inches makes the output show feet alone, as in 2'.
-            If feet_str = """" Then Inches = 0
+            If inch_str = """" Then Inches = 0
         Else 'not StackUp
             ' Example: 212.995833333333 becomes 212.996.
             Inches = Math.Round(Inches, 3) '212.995833333333->212.996
-            feet_str = Inches.ToString & """"
+            inch_str = Inches.ToString & """"
         End If
         ' Feet stays 0 when all_In_inches is set, so only inches are shown.
         If Feet > 0 Then
             If Inches > 0 Then
                 ' Example: 90 gives 7'-6".
-                decimal_str = IIf(isNegative, "-", "") + Feet.ToString + "'-" + feet_str
+                length_str = IIf(isNegative, "-", "") + Feet.ToString + "'-" + inch_str
             Else
-                decimal_str = IIf(isNegative, "-", "") + Feet.ToString + "'"
+                length_str = IIf(isNegative, "-", "") + Feet.ToString + "'"
             End If
         Else
             If Inches > 0 Then
-                decimal_str = IIf(isNegative, "-", "") + feet_str
+                length_str = IIf(isNegative, "-", "") + inch_str
             Else
                 ' Zero is returned as "0", without a sign or an inch mark.
-                decimal_str = "0"
+                length_str = "0"
             End If
         End If
         If StackUp = True Then
             If NoFormat = True Then
-                Return decimal_str
+                Return length_str
             Else
-                Return "\A1;" & decimal_str 'architectural font
+                Return "\A1;" & length_str 'architectural font
             End If
         Else
-            Return decimal_str
+            Return length_str
         End If
     End Function
 #End Region
