@@ -37,8 +37,7 @@ Friend Class frmLogTexts
                         ' The header reuses the column captions and is written only when the entry
                         ' has a title.
                         txLog.Text = lvLogs.Columns(0).Text & ":" & .Title & vbNewLine &
-                                     lvLogs.Columns(1).Text & ":" & .Status & vbNewLine &
-                                        "--------------------------" & vbNewLine
+                                     lvLogs.Columns(1).Text & ":" & .Status & LogTextSectionBreak
                     End If
                     txLog.Text += .Content
                 End With
@@ -99,12 +98,13 @@ Friend Class frmLogTexts
     End Sub
 
     Private Sub cmdTxDown_Click(sender As Object, e As EventArgs) Handles cmdTxDown.Click
-        ' This separator must match the one Init writes between header and content.
-        mTBX.ScrollToFindString(vbNewLine & "--------------------------" & vbNewLine, False)
+        ' Init writes this separator between header and content, and AddSectionBreak between
+        ' sections.
+        mTBX.ScrollToFindString(LogTextSectionBreak, False)
     End Sub
 
     Private Sub cmdTxUp_Click(sender As Object, e As EventArgs) Handles cmdTxUp.Click
-        mTBX.ScrollToFindString(vbNewLine & "--------------------------" & vbNewLine, True)
+        mTBX.ScrollToFindString(LogTextSectionBreak, True)
     End Sub
 
     Private Sub lvLogs_SizeChanged(sender As Object, e As EventArgs) Handles lvLogs.SizeChanged
