@@ -49,17 +49,11 @@ Public Class ComboBox_Filter
 
     Dim saveAcceptButton As Control
     Private Sub EnterTextbox(ByVal sender As Object, ByVal e As EventArgs)
-        Dim mform As Form
-        mform = mcombo.FindForm
-
-        mform.AcceptButton = Nothing
+        mcombo.FindForm.AcceptButton = Nothing
     End Sub
 
     Private Sub LeaveTextbox(ByVal sender As Object, ByVal e As EventArgs)
-        Dim mform As Form
-        mform = mcombo.FindForm
-
-        mform.AcceptButton = saveAcceptButton
+        mcombo.FindForm.AcceptButton = saveAcceptButton
     End Sub
 
 
@@ -83,9 +77,7 @@ Public Class ComboBox_Filter
         Else
             s = text.ToUpper
             For Each x In mcombo.Items
-                Dim tmp = CStr(x)
-                tmp = tmp.ToUpper
-                If tmp = s Then Return
+                If CStr(x).ToUpper = s Then Return
             Next
         End If
         mcombo.Items.Add(text)

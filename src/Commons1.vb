@@ -267,8 +267,7 @@ Public Class Commons1
             dialog.Description = Title
         End If
         dialog.ShowNewFolderButton = ShowNewFolderButton
-        Dim r As DialogResult = dialog.ShowDialog
-        If r = DialogResult.OK Then
+        If dialog.ShowDialog = DialogResult.OK Then
             Return dialog.SelectedPath
         Else 'no files selected
             ' When the dialog is cancelled, an empty string is returned.

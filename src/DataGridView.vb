@@ -11,9 +11,7 @@ Public Class DataGridViewTextAndImageColumn : Inherits DataGridViewTextBoxColumn
     End Sub
 
     Public Overrides Function Clone() As Object
-        Dim dataGridViewColumn As DataGridViewTextAndImageColumn = _
-          CType(MyBase.Clone(), DataGridViewTextAndImageColumn)
-        Return dataGridViewColumn
+        Return MyBase.Clone()
     End Function
 
     Private ReadOnly Property DataGridViewTextAndImageCellTemplate() As Object
@@ -54,8 +52,6 @@ Public Class DataGridViewTextAndImageCell : Inherits DataGridViewTextBoxCell
                 Me.Style.Padding = New _
                                    Padding(1, 1, 1, 1)
             Else
-
-                Dim paddingNormal As Padding = Me.Style.Padding
 
                 ' For example, a 16-pixel-wide image gives a left padding of 17.
                 Me.Style.Padding = New _

@@ -152,15 +152,13 @@ Public Class ProgressionBarX
     Dim pluses As Double
     Dim steps As Integer = 0
     Sub NextStepForward(Optional units As Integer = 1, Optional Message As String = Nothing)
-        Dim increment As Double
         Me.steps += units
         ' Without a step total there is nothing to divide by, so the bar stays where it is.
         If mtotalstep = 0 Then Return
         ' The sum is kept in units of 1/totalSteps, so it stays exact. With 200 steps and a total
         ' value of 100, each step adds 100/200. The bar only moves once the sum reaches 1, so here
         ' it moves on every second step.
-        increment = units * mtotalValue
-        pluses += increment
+        pluses += units * mtotalValue
         If pluses < mtotalstep Then
             Return
         End If

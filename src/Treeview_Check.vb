@@ -37,9 +37,8 @@ Public Class Treeview_Check
         ' Setting Checked inside nodCheck raises AfterCheck again; mfreeze keeps those nested
         ' events from cascading a second time.
         If mfreeze Then Return
-        Dim node = e.Node
         mfreeze = True
-        nodCheck(node)
+        nodCheck(e.Node)
         mfreeze = False
     End Sub
     Private Sub nodCheck(nod As TreeNode)

@@ -77,18 +77,12 @@ Friend Class frmLogTexts
 
 
     Private Sub lvLogs_SelectedIndexChanged(sender As Object, e As EventArgs) Handles lvLogs.SelectedIndexChanged
-        Dim lvItem As ListViewItem
-        Dim aItem As LogText
-
         If lvLogs.SelectedItems.Count = 0 Then
             Exit Sub
         End If
-        lvItem = lvLogs.SelectedItems(0)
         ' List rows were added in collection order and never sorted, so the row index is the entry
         ' index.
-        aItem = mLogTexts.Item(lvItem.Index)
-
-        txLog.Text = aItem.Content
+        txLog.Text = mLogTexts.Item(lvLogs.SelectedItems(0).Index).Content
     End Sub
 
     Private Sub cmdCancel_Click(sender As Object, e As EventArgs) Handles cmdCancel.Click
