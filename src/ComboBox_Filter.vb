@@ -18,8 +18,8 @@ Public Class ComboBox_Filter
         AddHandler mcombo.Validated, AddressOf Validated
         AddHandler mcombo.KeyPress, AddressOf KeyPress
 
-        AddHandler mcombo.Enter, AddressOf EnterTextbox
-        AddHandler mcombo.Leave, AddressOf LeaveTextbox
+        AddHandler mcombo.Enter, AddressOf EnterCombo
+        AddHandler mcombo.Leave, AddressOf LeaveCombo
         ' FindForm is read here, so the combo must already be on a form when this is constructed.
         saveAcceptButton = mcombo.FindForm.AcceptButton
     End Sub
@@ -48,11 +48,11 @@ Public Class ComboBox_Filter
     End Sub
 
     Dim saveAcceptButton As Control
-    Private Sub EnterTextbox(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub EnterCombo(ByVal sender As Object, ByVal e As EventArgs)
         mcombo.FindForm.AcceptButton = Nothing
     End Sub
 
-    Private Sub LeaveTextbox(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub LeaveCombo(ByVal sender As Object, ByVal e As EventArgs)
         mcombo.FindForm.AcceptButton = saveAcceptButton
     End Sub
 
@@ -95,8 +95,8 @@ Public Class ComboBox_Filter
                     RemoveHandler mcombo.SelectedIndexChanged, AddressOf selectIndexChanged
                     RemoveHandler mcombo.Validated, AddressOf Validated
                     RemoveHandler mcombo.KeyPress, AddressOf KeyPress
-                    RemoveHandler mcombo.Enter, AddressOf EnterTextbox
-                    RemoveHandler mcombo.Leave, AddressOf LeaveTextbox
+                    RemoveHandler mcombo.Enter, AddressOf EnterCombo
+                    RemoveHandler mcombo.Leave, AddressOf LeaveCombo
                 Catch
                 End Try
                 mcombo = Nothing

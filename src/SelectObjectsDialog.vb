@@ -61,28 +61,28 @@ Public Class SelectObjectsDialog
         ' Store the collection for future use
         mForEachCollection = forEachCollection
 
-        Dim objObject As Object, objProperty As ListViewItem
+        Dim objObject As Object, objItem As ListViewItem
 
         ' Loop throught the collection and add items to list
         For Each objObject In forEachCollection
             ' Add the object to the list. The following line gets the specified
             ' property from the object and displays it.
             If PropertyName = "" Then
-                objProperty = MyListView.Items.Add(objObject)
+                objItem = MyListView.Items.Add(objObject)
             Else
                 ' The following lines go retrieve the following property of the
                 ' passed value and add it to the listview.
                 Try
                     ' The name is read as a property first. If that throws for any reason, it is
                     ' called as a method instead.
-                    objProperty = MyListView.Items.Add(CallByName(objObject, PropertyName, CallType.Get))
+                    objItem = MyListView.Items.Add(CallByName(objObject, PropertyName, CallType.Get))
                 Catch ex As Exception
-                    objProperty = MyListView.Items.Add(CallByName(objObject, PropertyName, CallType.Method))
+                    objItem = MyListView.Items.Add(CallByName(objObject, PropertyName, CallType.Method))
                 End Try
             End If
 
             ' Specify the current tag
-            objProperty.Tag = objObject
+            objItem.Tag = objObject
         Next
 
     End Sub
